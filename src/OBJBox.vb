@@ -1004,7 +1004,7 @@ Public Class OBJBox
     MyBase.ApplyPropertyBagToObject(jsonDataContent)
     Try
       ' NULL keeps the current image file instead of clearing it, and any failure is ignored.
-      If jsonDataContent.Contains("imgFile") Then
+      If jsonDataContent.ContainsKey("imgFile") Then
         If CStr(jsonDataContent("imgFile")) <> "NULL" Then
           m_BodyBGFilename = m_kernel.FileToAbsolutePath(CStr(jsonDataContent("imgFile")))
         End If
