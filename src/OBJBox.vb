@@ -376,9 +376,9 @@ Public Class OBJBox
     Dim real_ax As Integer
 
     For i = 0 To bmpHeight - 1
-      ptrRowCurrent = CType(ptr.ToInt32 + (i * stride), IntPtr)
+      ptrRowCurrent = CType(ptr.ToInt64 + (i * stride), IntPtr)
       For j = 0 To bmpWidth - 1
-        offsetShadow = CType(ptrRowCurrent.ToInt32 + (j * bitsPerPixel), IntPtr)
+        offsetShadow = CType(ptrRowCurrent.ToInt64 + (j * bitsPerPixel), IntPtr)
         alphaShadow = ReadByte(offsetShadow, aOffset)
         ' Only pixels whose alpha is exactly Ashadow act as sources. Anti-aliased edges and pixels
         ' with any other alpha do not spread.
@@ -387,8 +387,8 @@ Public Class OBJBox
           real_ay = i + ay
           If (real_ay < 0) Then Continue For
           If (real_ay >= bmpHeight) Then Continue For
-          ptrRowShadow = CType(ptr.ToInt32 + (real_ay * stride), IntPtr)
-          ptrRowShape = CType(ptrShape.ToInt32 + (real_ay * stride), IntPtr)
+          ptrRowShadow = CType(ptr.ToInt64 + (real_ay * stride), IntPtr)
+          ptrRowShape = CType(ptrShape.ToInt64 + (real_ay * stride), IntPtr)
           For ax = -shift To shift
             If ay = 0 And ax = 0 Then Continue For
             real_ax = j + ax
@@ -396,14 +396,14 @@ Public Class OBJBox
             If (real_ax >= bmpWidth) Then Continue For
 
             Try
-              offsetShape = CType(ptrRowShape.ToInt32 + (real_ax * bitsPerPixel), IntPtr)
+              offsetShape = CType(ptrRowShape.ToInt64 + (real_ax * bitsPerPixel), IntPtr)
               alphaShape = ReadByte(offsetShape, aOffset)
 
               ' Nothing is painted where the box itself sits. bitmapShape holds the untranslated
               ' shape in the shadow colour, so any neighbour that is solid there stays as it is.
               If (alphaShape = Ashadow) Then Continue For
 
-              offsetShadow = CType(ptrRowShadow.ToInt32 + (real_ax * bitsPerPixel), IntPtr)
+              offsetShadow = CType(ptrRowShadow.ToInt64 + (real_ax * bitsPerPixel), IntPtr)
               alphaShadow = ReadByte(offsetShadow, aOffset)
               If (alphaShadow = Ashadow) Then Continue For
 
