@@ -153,34 +153,45 @@ Namespace LMWebCreatorKernelRes11
     End Class
 
     ''' <summary>
-    ''' An editable combo of the project palette's colour names; Couleur is the colour string.
-    ''' SettingChanged is raised when the user picks a colour, or types one and leaves the combo.
+    ''' A label (the control's Text) and an editable combo of the project palette's colour names;
+    ''' Couleur is the colour string. SettingChanged is raised when the user picks a colour, or
+    ''' types one and leaves the combo.
     ''' </summary>
     Public Class UCLibColorCombo
         Inherits UserControl
         Public WithEvents Combo As New ComboBox
+        Private ReadOnly m_label As New Label With {.AutoSize = True, .Top = 4}
         Public Event SettingChanged()
         Public Property CheckBoxTrans As Boolean
         Public Property HideTrans As Boolean
-        Public Property LabelOffsetX As Integer
         Public Property NoPalette As Boolean
         Private m_couleur As String = ""
 
         Public Sub New()
+            Controls.Add(m_label)
             Controls.Add(Combo)
         End Sub
 
-        Public Property ComboOffsetX As Integer
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            MyBase.OnTextChanged(e)
+            m_label.Text = Text
+        End Sub
+
+        Public Property LabelOffsetX As Integer
             Get
-                Return Combo.Left
+                Return m_label.Left
             End Get
             Set(ByVal value As Integer)
-                Combo.Left = value
+                m_label.Left = value
             End Set
         End Property
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
+        ''' <summary>Where the combo starts, or further right when the label is wider.</summary>
+        Public Property ComboOffsetX As Integer
+
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            Combo.Left = Math.Max(ComboOffsetX, m_label.Right + 4)
             Combo.Width = Math.Max(0, Width - Combo.Left)
         End Sub
 
