@@ -184,9 +184,9 @@ Public Class OBJBox
     Dim strFileName As String = ""
     m_kernel.GetCurrentHTMLName(strFileName)
     Dim fiHTML As New System.IO.FileInfo(strFileName)
-    System.IO.Directory.CreateDirectory(fiHTML.DirectoryName + "\images")
-    strFileName = fiHTML.DirectoryName + "\images\" + fiHTML.Name.Substring(0, fiHTML.Name.Length - fiHTML.Extension.Length) + "_" + m_objectwrp.objectname + ".png"
-    Dim tmppic As String = fiHTML.DirectoryName + "\images\" + fiHTML.Name.Substring(0, fiHTML.Name.Length - fiHTML.Extension.Length) + "_" + m_objectwrp.objectname + "tmp.png"
+    System.IO.Directory.CreateDirectory(System.IO.Path.Combine(fiHTML.DirectoryName, "images"))
+    strFileName = System.IO.Path.Combine(fiHTML.DirectoryName, "images", fiHTML.Name.Substring(0, fiHTML.Name.Length - fiHTML.Extension.Length) + "_" + m_objectwrp.objectname + ".png")
+    Dim tmppic As String = System.IO.Path.Combine(fiHTML.DirectoryName, "images", fiHTML.Name.Substring(0, fiHTML.Name.Length - fiHTML.Extension.Length) + "_" + m_objectwrp.objectname + "tmp.png")
     Try
       Dim bmp As Bitmap = New Bitmap(w, h, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
       Dim g As Graphics = Graphics.FromImage(bmp)

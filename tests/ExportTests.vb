@@ -1,0 +1,82 @@
+Public Class ExportTests
+    Private Const Rule As String = "#box1 {position:absolute;left:10px;top:20px;width:300px;height:250px;}"
+
+    ''' <summary>A box whose kernel exports to page.html in the project folder.</summary>
+    Private Shared Function ExportedBox(ByRef kernel As CLMKernel) As OBJBox
+        kernel = NewKernel()
+        kernel.HTMLName = Path.Combine(kernel.ProjectFolder, "page.html")
+        Dim box As OBJBox = NewBox(kernel)
+        box.m_objectwrp.PaddingLeft = 10 : box.m_objectwrp.PaddingRight = 10
+        box.m_objectwrp.PaddingTop = 5 : box.m_objectwrp.PaddingBottom = 5
+        Return box
+    End Function
+
+    Private Shared Function Css(ByVal box As OBJBox, ByVal frameRule As String) As String()
+        Dim text As New StringWriter
+        box.ExportCSSObject(New KernFileIO.KernFileIO(text), Rule, frameRule, "box1", 1, True, 10, 20, 300, 250)
+        Return text.ToString().Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    <Fact>
+    Public Sub ExportCSSObjectWritesThePaddedRuleAndThePicture()
+        Dim kernel As CLMKernel = Nothing
+        Dim box As OBJBox = ExportedBox(kernel)
+        Assert.Equal({"#box1 {position:absolute;left:10px;top:20px;width:280px;height:240px;padding:5px 10px 5px 10px;background:url('images/page_box1.png');background-repeat:no-repeat;}"}, Css(box, ""))
+        Dim picture As String = Path.Combine(kernel.ProjectFolder, "images", "page_box1.png")
+        Using bmp As New Bitmap(picture)
+            Assert.Equal(New Size(300, 250), bmp.Size)
+        End Using
+        Assert.False(File.Exists(Path.Combine(kernel.ProjectFolder, "images", "page_box1tmp.png")))
+    End Sub
+
+    <Fact>
+    Public Sub ExportCSSObjectFrameAndAutoHeightRules()
+        Dim kernel As CLMKernel = Nothing
+        Dim box As OBJBox = ExportedBox(kernel)
+        Dim frame As String = "#box1Frame {border:1px solid red;}"
+        Assert.Equal({"#box1 {position:absolute;left:10px;top:20px;width:280px;height:240px;}", frame,
+                      "#box1Childs {padding:5px 10px 5px 10px;width:280px;height:240px;background:url('images/page_box1.png');background-repeat:no-repeat;}"},
+                     Css(box, frame))
+
+        box.m_objectwrp.Children.Add("text1")
+        box.m_objectwrp.autoheight = True
+        Assert.Empty(Css(box, ""))
+        box.m_Shape = 2
+        Assert.NotEmpty(Css(box, ""))
+    End Sub
+
+    ''' <summary>ExportHTMLLayoutObjectPre, a child's div where there are children, then Next.</summary>
+    Private Shared Function Html(ByVal box As OBJBox, ByVal frame As Boolean) As String
+        Dim text As New StringWriter
+        Dim fio As New KernFileIO.KernFileIO(text)
+        Dim tab As Integer = 0
+        box.ExportHTMLLayoutObjectPre(fio, If(frame, "<div id='box1Frame'>", ""), If(frame, "</div>", ""), "", "box1", tab)
+        If box.m_objectwrp.ChildCount() > 0 Then fio.WriteString("<div id='text1'></div>")
+        box.ExportHTMLLayoutObjectNext(fio, If(frame, "</div>", ""), tab)
+        Dim written As String = text.ToString()
+        Assert.Equal(written.Split({"<div"}, StringSplitOptions.None).Length, written.Split({"</div>"}, StringSplitOptions.None).Length)
+        Return written
+    End Function
+
+    <Fact>
+    Public Sub ExportHTMLLayoutBalancesItsDivs()
+        Dim kernel As CLMKernel = Nothing
+        Dim box As OBJBox = ExportedBox(kernel)
+        Assert.Equal("<div id='box1'></div>" & Environment.NewLine, Html(box, False))
+        Assert.Contains("box1Childs", Html(box, True))
+        box.m_objectwrp.Children.Add("text1")
+        Assert.Contains("box1'>" & Environment.NewLine & "<div id='text1'>", Html(box, False))
+        Assert.Contains("<div id='box1Frame'>", Html(box, True))
+        box.m_objectwrp.autoheight = True
+        Dim autoHeight As String = Html(box, True)
+        Assert.True(autoHeight.IndexOf("box1Top") < autoHeight.IndexOf("box1Middle"))
+        Assert.True(autoHeight.IndexOf("text1") < autoHeight.IndexOf("box1Bottom"))
+    End Sub
+
+    <Fact>
+    Public Sub ExportToDHTMLWritesTheLMDivLine()
+        Dim text As New StringWriter
+        NewBox().ExportToDHTML(New KernFileIO.KernFileIO(text), "box1", "'box1',1,true")
+        Assert.Equal("LMObjects[objindex++] = LMDiv('box1',1,true);" & Environment.NewLine, text.ToString())
+    End Sub
+End Class
