@@ -54,13 +54,13 @@ Public Class DrawingTests
 
     <Fact>
     Public Sub BackgroundImageKeepsItsRatioOrStretches()
-        Dim kernel As CLMKernel = NewKernel()
-        Dim image As String = Path.Combine(kernel.ProjectFolder, "red.png")
+        Dim page As Host.Page = NewPage()
+        Dim image As String = Path.Combine(page.Kernel.ProjectFolder, "red.png")
         Using red As New Bitmap(100, 50)
             Graphics.FromImage(red).Clear(Color.Red)
             red.Save(image)
         End Using
-        Dim box As OBJBox = NewBox(kernel)
+        Dim box As OBJBox = NewBox(page)
         box.m_BodyBGFilename = image
         box.m_BodyBGBitmapKeepRatio = OBJBox.BgBitmapKeepRatio
         ' The body is 288 x 238: the 2:1 image fits as 288 x 144 from row 47.

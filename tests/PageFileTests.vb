@@ -1,22 +1,14 @@
 Public Class PageFileTests
     <Fact>
     Public Sub SaveThenLoadGivesTheSameSettings()
-        Dim kernel As CLMKernel = NewKernel()
-        Dim image As String = Path.Combine(kernel.ProjectFolder, "my  back image.png")
+        Dim page As Host.Page = NewPage()
+        Dim image As String = Path.Combine(page.Kernel.ProjectFolder, "my  back image.png")
         File.WriteAllBytes(image, {0})
-        Dim box As OBJBox = NewBox(kernel)
-        box.m_Shape = 3 : box.m_ShapeRoundness = 7 : box.m_BorderThickness = 2
-        box.m_BorderColor = "ARGB:FF112233" : box.m_ShadowColor = "GlobalColor3"
-        box.m_BodyGradientColor1 = "GlobalColor2" : box.m_BodyGradientColor2 = "ARGB:80FFFFFF"
-        box.m_LightAngle = 45 : box.m_Elevation = 6 : box.m_ShadowBlur = 3 : box.m_BodyGradientStyle = 5
-        box.m_BodyBGBitmapKeepRatio = OBJBox.BgBitmapKeepRatio : box.m_BodyBGFilename = image
-        box.m_Header = True : box.m_HeaderHeight = 20 : box.m_HeaderGradientStyle = 1
-        box.m_HeaderGradientColor1 = "GlobalColor1" : box.m_HeaderGradientColor2 = "GlobalColor3"
-        box.m_Footer = True : box.m_FooterHeight = 12 : box.m_FooterGradientStyle = 2
-        box.m_FooterGradientColor1 = "GlobalColor4" : box.m_FooterGradientColor2 = "ARGB:FF00FF00"
+        Dim box As OBJBox = NewBox(page)
+        Customise(box, image)
         box.m_objectwrp.IsCanBeParent = False
 
-        Dim copy As OBJBox = NewBox(kernel, "box2")
+        Dim copy As OBJBox = NewBox(page)
         Assert.True(LoadInto(copy, Saved(box)))
 
         Assert.Equal(Saved(box), Saved(copy))
@@ -31,8 +23,9 @@ Public Class PageFileTests
 
     <Fact>
     Public Sub LoadReadsTheImageFieldsByPageVersion()
-        Dim kernel As CLMKernel = NewKernel()
-        Dim box As OBJBox = NewBox(kernel)
+        Dim page As Host.Page = NewPage()
+        Dim kernel As CLMKernel = page.Kernel
+        Dim box As OBJBox = NewBox(page)
         Dim errors As New StringWriter
         Dim before As TextWriter = Console.Error
         Console.SetError(errors)
@@ -42,7 +35,7 @@ Public Class PageFileTests
             Console.SetError(before)
         End Try
         Assert.Equal(Path.Combine(kernel.ProjectFolder, "IMAGES", "gone.png"), box.m_BodyBGFilename)
-        Assert.Contains("box1", errors.ToString())
+        Assert.Contains("Box1", errors.ToString())
         Assert.Contains(kernel.PageFilename, errors.ToString())
 
         Assert.True(LoadInto(box, Record("1 NULL")))
@@ -63,10 +56,11 @@ Public Class PageFileTests
 
     <Fact>
     Public Sub PreSaveImportsTheImageAndSaveWritesItsRelativePath()
-        Dim outside As String = Path.Combine(NewKernel().ProjectFolder, "back.png")
+        Dim outside As String = Path.Combine(NewPage().Kernel.ProjectFolder, "back.png")
         File.WriteAllBytes(outside, {1, 2, 3})
-        Dim kernel As CLMKernel = NewKernel()
-        Dim box As OBJBox = NewBox(kernel)
+        Dim page As Host.Page = NewPage()
+        Dim kernel As CLMKernel = page.Kernel
+        Dim box As OBJBox = NewBox(page)
         box.m_BodyBGFilename = outside
         box.PreSave()
         Dim imported As String = Path.Combine(kernel.ProjectFolder, "IMAGES", "back.png")

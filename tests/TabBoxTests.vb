@@ -53,7 +53,7 @@ Public Class TabBoxTests
         field.Text = "12"
         Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Enter))
         Assert.Equal(12, box.m_ShapeRoundness)
-        Assert.Equal({"box1"}, kernel.UndoSteps)
+        Assert.Equal({"Box1"}, kernel.UndoSteps)
         Assert.Equal(1, reflected)
 
         Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Enter))
@@ -107,10 +107,10 @@ Public Class TabBoxTests
 
     <Fact>
     Public Sub ASecondBoxReusesTheCachedPanelWithItsOwnValues()
-        Dim first As OBJBox = BoxWithOwnPanel()
-        Dim kernel As CLMKernel = Nothing
-        first.m_objectwrp.GetKernel(kernel)
-        Dim second As OBJBox = NewBox(kernel, "box2")
+        Dim page As Host.Page = NewPage()
+        Dim first As OBJBox = NewBox(page)
+        first.m_objectwrp.dllname = Guid.NewGuid().ToString()
+        Dim second As OBJBox = NewBox(page)
         second.m_objectwrp.dllname = first.m_objectwrp.dllname
         second.m_BorderThickness = 6
 

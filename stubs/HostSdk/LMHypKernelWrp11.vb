@@ -121,8 +121,12 @@ Namespace LMHypKernelWrp11
             Return False
         End Function
 
-        ''' <summary>Copies file into the project's subfolder and points file at the copy.</summary>
+        ''' <summary>
+        ''' Copies file into the project's subfolder and points file at the copy; a missing file
+        ''' stays as it is.
+        ''' </summary>
         Public Sub ImportFileToProject(ByRef file As String, ByVal folder As String)
+            If Not System.IO.File.Exists(file) Then Return
             Dim target As String = Path.Combine(ProjectFolder, folder, Path.GetFileName(file))
             If Path.GetFullPath(file) <> target Then
                 Directory.CreateDirectory(Path.GetDirectoryName(target))
