@@ -6,7 +6,7 @@ Public Class EditorForm
     Private ReadOnly m_list As New ListView With {.Dock = DockStyle.Left, .Width = 110, .MultiSelect = False, .HideSelection = False}
     Private ReadOnly m_thumbs As New ImageList With {.ImageSize = New Size(64, 53), .ColorDepth = ColorDepth.Depth32Bit}
     Private ReadOnly m_canvas As New Canvas With {.Dock = DockStyle.Fill, .BackColor = Color.White}
-    Private ReadOnly m_tabs As New TabControl With {.Dock = DockStyle.Right, .Width = 330, .Multiline = True}
+    Private ReadOnly m_tabs As New TabControl With {.Dock = DockStyle.Right, .Width = 400}
     Private ReadOnly m_boxTab As New TabPage("Box") With {.AutoScroll = True}
     Private ReadOnly m_grid As New PropertyGrid With {.Dock = DockStyle.Fill}
     Private ReadOnly m_options As New HostTab, m_actions As New HostTab, m_rollOver As New HostTab, m_position As New HostTab, m_link As New HostTab
@@ -24,7 +24,7 @@ Public Class EditorForm
     Public Sub New(ByVal page As Page)
         m_page = page
         Text = "Host - " & page.Kernel.PageFilename
-        Size = New Size(1000, 700)
+        Size = New Size(1080, 700)
         m_list.LargeImageList = m_thumbs
         m_tabs.TabPages.Add(m_boxTab)
         AddTab("Properties", m_grid)
