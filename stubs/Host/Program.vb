@@ -24,8 +24,9 @@ Module Program
                 Page.Load(args(1)).Export(args(2))
             ElseIf command = "bag" AndAlso args.Length = 4 AndAlso File.Exists(args(3)) Then
                 Dim page As Page = Page.Load(args(1))
-                If page.Find(args(2)) Is Nothing Then Return ShowUsage()
-                page.Find(args(2)).Box.ApplyPropertyBag(File.ReadAllText(args(3)))
+                Dim target As PageBox = page.Find(args(2))
+                If target Is Nothing Then Return ShowUsage()
+                target.Box.ApplyPropertyBag(File.ReadAllText(args(3)))
                 page.Save()
             Else
                 Return ShowUsage()
