@@ -1007,6 +1007,7 @@ Public Class OBJBox
       If jsonDataContent.ContainsKey("imgFile") Then
         If CStr(jsonDataContent("imgFile")) <> "NULL" Then
           m_BodyBGFilename = m_kernel.FileToAbsolutePath(CStr(jsonDataContent("imgFile")))
+          m_bmpbox = Nothing
         End If
       End If
     Catch

@@ -32,9 +32,19 @@ Public Class HostJobTests
     Public Sub ThePropertyBagSetsTheImageFileAndNullKeepsIt()
         Dim page As Host.Page = NewPage()
         Dim box As OBJBox = NewBox(page)
-        box.ApplyPropertyBag("{""imgFile"":""pics/back one.png""}")
+        Dim drawn As New Bitmap(300, 250)
+        box.Draw(Graphics.FromImage(drawn), 0, 0, 300, 250)
         Dim image As String = Path.Combine(page.Kernel.ProjectFolder, "pics", "back one.png")
+        Directory.CreateDirectory(Path.GetDirectoryName(image))
+        Using red As New Bitmap(100, 50)
+            Graphics.FromImage(red).Clear(Color.Red)
+            red.Save(image)
+        End Using
+        box.ApplyPropertyBag("{""imgFile"":""pics/back one.png""}")
         Assert.Equal(image, box.m_BodyBGFilename)
+        ' The box drawn before the bag shows the new image from then on.
+        box.Draw(Graphics.FromImage(drawn), 0, 0, 300, 250)
+        Assert.Equal(Color.Red.ToArgb(), drawn.GetPixel(144, 119).ToArgb())
         box.ApplyPropertyBag("{""imgFile"":""NULL""}")
         Assert.Equal(image, box.m_BodyBGFilename)
     End Sub
