@@ -188,10 +188,10 @@ Public Class OBJBox
     strFileName = System.IO.Path.Combine(fiHTML.DirectoryName, "images", fiHTML.Name.Substring(0, fiHTML.Name.Length - fiHTML.Extension.Length) + "_" + m_objectwrp.objectname + ".png")
     Dim tmppic As String = System.IO.Path.Combine(fiHTML.DirectoryName, "images", fiHTML.Name.Substring(0, fiHTML.Name.Length - fiHTML.Extension.Length) + "_" + m_objectwrp.objectname + "tmp.png")
     Try
-      Dim bmp As Bitmap = New Bitmap(w, h, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-      Dim g As Graphics = Graphics.FromImage(bmp)
-      Draw(g, 0, 0, w, h)
-      bmp.Save(tmppic)
+      Using bmp As Bitmap = New Bitmap(w, h, System.Drawing.Imaging.PixelFormat.Format32bppArgb), g As Graphics = Graphics.FromImage(bmp)
+        Draw(g, 0, 0, w, h)
+        bmp.Save(tmppic)
+      End Using
     Catch ex As Exception
     End Try
     Dim strPicInFrames = m_vbh.OptimiseFileCompare(m_kernel, strFileName, tmppic)
@@ -447,6 +447,7 @@ Public Class OBJBox
       graph.SmoothingMode = SmoothingMode.AntiAlias
     End If
     graph.FillPath(br, path)
+    brushClear.Dispose()
   End Sub
 
   ''' <summary>
@@ -534,6 +535,15 @@ Public Class OBJBox
       DrawPath(g, pathInner, pathInnerTrans, brushFooter)
     End If
 
+    g.Dispose()
+    g1.Dispose()
+    gShape.Dispose()
+    bmp1.Dispose()
+    bmpShape.Dispose()
+    brushClear.Dispose()
+    brush.Dispose()
+    pathTrans.Dispose()
+    aTrans.Dispose()
     Return bmp
   End Function
 
@@ -843,6 +853,7 @@ Public Class OBJBox
         cb.GetBmpBestFitRect(res_w, res_h, rect)
         Dim bmpTexture As New Bitmap(res_w, res_h, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim gbmpTexture As Graphics = Graphics.FromImage(bmpTexture)
+        brushFrame.Dispose()
         brushFrame = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
         gbmpTexture.FillRectangle(brushFrame, 0, 0, res_w, res_h)
         If m_BodyBGBitmapKeepRatio = BgBitmapStretch Then
@@ -850,7 +861,10 @@ Public Class OBJBox
         Else
           cb.Draw(gbmpTexture, rect.X, rect.Y, rect.Width, rect.Height)
         End If
+        gbmpTexture.Dispose()
+        brushFrame.Dispose()
         brushFrame = New TextureBrush(bmpTexture)
+        bmpTexture.Dispose()
       End Using
     End If
     Dim brushHeader As Brush = GetBrush(m_HeaderGradientStyle, headercolor1, headercolor2, intx, inty, intw + 1, m_HeaderHeight + 1)
