@@ -3,13 +3,6 @@ Public Class DrawingTests
     Private Shared ReadOnly Black As Integer = Color.Black.ToArgb()
     Private Shared ReadOnly Red As Integer = Color.Red.ToArgb()
 
-    ''' <summary>The box drawn with Draw on a transparent bitmap of its own size.</summary>
-    Private Shared Function Drawn(ByVal box As OBJBox) As Bitmap
-        Dim bmp As New Bitmap(300, 250, Imaging.PixelFormat.Format32bppArgb)
-        box.Draw(Graphics.FromImage(bmp), 0, 0, 300, 250)
-        Return bmp
-    End Function
-
     Private Shared Function Rgb(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
         Return bmp.GetPixel(x, y).ToArgb()
     End Function
@@ -56,10 +49,7 @@ Public Class DrawingTests
     Public Sub BackgroundImageKeepsItsRatioOrStretches()
         Dim page As Host.Page = NewPage()
         Dim image As String = Path.Combine(page.Kernel.ProjectFolder, "red.png")
-        Using red As New Bitmap(100, 50)
-            Graphics.FromImage(red).Clear(Color.Red)
-            red.Save(image)
-        End Using
+        SaveRedImage(image)
         Dim box As OBJBox = NewBox(page)
         box.m_BodyBGFilename = image
         box.m_BodyBGBitmapKeepRatio = OBJBox.BgBitmapKeepRatio

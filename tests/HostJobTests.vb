@@ -32,19 +32,13 @@ Public Class HostJobTests
     Public Sub ThePropertyBagSetsTheImageFileAndNullKeepsIt()
         Dim page As Host.Page = NewPage()
         Dim box As OBJBox = NewBox(page)
-        Dim drawn As New Bitmap(300, 250)
-        box.Draw(Graphics.FromImage(drawn), 0, 0, 300, 250)
+        Drawn(box)
         Dim image As String = Path.Combine(page.Kernel.ProjectFolder, "pics", "back one.png")
-        Directory.CreateDirectory(Path.GetDirectoryName(image))
-        Using red As New Bitmap(100, 50)
-            Graphics.FromImage(red).Clear(Color.Red)
-            red.Save(image)
-        End Using
+        SaveRedImage(image)
         box.ApplyPropertyBag("{""imgFile"":""pics/back one.png""}")
         Assert.Equal(image, box.m_BodyBGFilename)
         ' The box drawn before the bag shows the new image from then on.
-        box.Draw(Graphics.FromImage(drawn), 0, 0, 300, 250)
-        Assert.Equal(Color.Red.ToArgb(), drawn.GetPixel(144, 119).ToArgb())
+        Assert.Equal(Color.Red.ToArgb(), Drawn(box).GetPixel(144, 119).ToArgb())
         box.ApplyPropertyBag("{""imgFile"":""NULL""}")
         Assert.Equal(image, box.m_BodyBGFilename)
     End Sub

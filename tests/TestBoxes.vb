@@ -12,6 +12,22 @@ Module TestBoxes
         Return If(page, NewPage()).InsertBox().Box
     End Function
 
+    ''' <summary>The box drawn with Draw on a transparent bitmap of its own size.</summary>
+    Function Drawn(ByVal box As OBJBox) As Bitmap
+        Dim bmp As New Bitmap(300, 250, Imaging.PixelFormat.Format32bppArgb)
+        box.Draw(Graphics.FromImage(bmp), 0, 0, 300, 250)
+        Return bmp
+    End Function
+
+    ''' <summary>Saves a 100 x 50 all-red image at the path, making its folder.</summary>
+    Sub SaveRedImage(ByVal file As String)
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Using red As New Bitmap(100, 50)
+            Graphics.FromImage(red).Clear(Color.Red)
+            red.Save(file)
+        End Using
+    End Sub
+
     ''' <summary>Gives every setting of the box a value other than its default.</summary>
     Sub Customise(ByVal box As OBJBox, ByVal image As String)
         box.m_Shape = 3 : box.m_ShapeRoundness = 7 : box.m_BorderThickness = 2
