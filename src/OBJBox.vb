@@ -193,6 +193,7 @@ Public Class OBJBox
         bmp.Save(tmppic)
       End Using
     Catch ex As Exception
+      Return False
     End Try
     Dim strPicInFrames = m_vbh.OptimiseFileCompare(m_kernel, strFileName, tmppic)
     strPicInFrames = strPicInFrames
