@@ -120,7 +120,8 @@ Public Class Page
         End Using
     End Sub
 
-    ''' <summary>One HTML file: the boxes' CSS, their layout with child divs, and their script lines.</summary>
+    ''' <summary>One HTML file: the boxes' CSS, their layout with child divs, and their script lines;
+    ''' a box whose CSS cannot be exported throws InvalidDataException naming it.</summary>
     Public Sub Export(ByVal htmlFile As String)
         Kernel.HTMLName = Path.GetFullPath(htmlFile)
         Using writer As New StreamWriter(htmlFile)
@@ -132,7 +133,9 @@ Public Class Page
                 Dim pb As PageBox = Boxes(i)
                 Dim rule As String = "#" & pb.Name & " {position:absolute;left:" & pb.X & "px;top:" & pb.Y & "px;width:" & pb.Obj.w & "px;height:" & pb.Obj.h & "px;}"
                 Dim frameRule As String = If(pb.Frame, "#" & pb.Name & "Frame {position:relative;}", "")
-                pb.Box.ExportCSSObject(fio, rule, frameRule, pb.Name, i + 1, True, pb.X, pb.Y, pb.Obj.w, pb.Obj.h)
+                If Not pb.Box.ExportCSSObject(fio, rule, frameRule, pb.Name, i + 1, True, pb.X, pb.Y, pb.Obj.w, pb.Obj.h) Then
+                    Throw New InvalidDataException("Box " & pb.Name & " could not be exported to " & htmlFile)
+                End If
             Next
             writer.WriteLine("</style></head>")
             writer.WriteLine("<body>")
