@@ -57,11 +57,11 @@ Public Class OBJBox
   ''' writes them. Any parse failure returns False and leaves the fields read so far changed.
   ''' </summary>
   Public Overrides Function Load(ByVal fio As KernFileIO.KernFileIO) As Boolean
-    Dim japon As String = ""
+    Dim record As String = ""
 
     Try
-      fio.LoadStringW(japon)
-      Dim codes() As String = japon.Split(" ")
+      fio.LoadStringW(record)
+      Dim codes() As String = record.Split(" ")
       m_Shape = CInt(codes(0))
       m_ShapeRoundness = CInt(codes(1))
       m_BorderThickness = CInt(codes(2))
@@ -71,8 +71,8 @@ Public Class OBJBox
       fio.LoadStringW(m_BodyGradientColor1)
       fio.LoadStringW(m_BodyGradientColor2)
 
-      fio.LoadStringW(japon)
-      codes = japon.Split(" ")
+      fio.LoadStringW(record)
+      codes = record.Split(" ")
       m_LightAngle = CInt(codes(0))
       m_Elevation = CInt(codes(1))
       m_ShadowBlur = CInt(codes(2))
@@ -99,16 +99,16 @@ Public Class OBJBox
         End Try
       End If
 
-      fio.LoadStringW(japon)
-      codes = japon.Split(" ")
+      fio.LoadStringW(record)
+      codes = record.Split(" ")
       m_Header = CBool(codes(0))
       m_HeaderHeight = CInt(codes(1))
       m_HeaderGradientStyle = CInt(codes(2))
       fio.LoadStringW(m_HeaderGradientColor1)
       fio.LoadStringW(m_HeaderGradientColor2)
 
-      fio.LoadStringW(japon)
-      codes = japon.Split(" ")
+      fio.LoadStringW(record)
+      codes = record.Split(" ")
       m_Footer = CBool(codes(0))
       m_FooterHeight = CInt(codes(1))
       m_FooterGradientStyle = CInt(codes(2))
