@@ -315,7 +315,7 @@ Public Class OBJBox
   Public Sub Blur(ByVal bitmapShape As Bitmap, ByVal bitmapShadow As Bitmap, ByVal valblur As Integer, ByVal Ashadow As Byte, ByVal Rshadow As Byte, ByVal Gshadow As Byte, ByVal Bshadow As Byte)
     Const MAXMatrixSize As Integer = 21
     Dim i As Integer, j As Integer
-    Dim redPixel As Integer
+    Dim alphaCone As Integer
     Dim matrixShadow(MAXMatrixSize, MAXMatrixSize) As Byte
     Dim bmpHeight As Integer, bmpWidth As Integer, shift As Integer, valmatrix As Integer, stride As Integer
     Dim distToCenter As Double, centerd As Double
@@ -363,7 +363,7 @@ Public Class OBJBox
     ' In 32bpp ARGB memory the bytes run B, G, R, A, so byte 3 is alpha and bytes 0 to 2 are
     ' written below as blue, green and red.
     Dim aOffset As Integer = 3
-    Dim bitsPerPixel As Integer = 4 'grayscale : 1
+    Dim bytesPerPixel As Integer = 4 'grayscale : 1
     Dim alphaShape As Integer
     Dim alphaShadow As Integer
     Dim ptrRowCurrent As IntPtr
@@ -379,7 +379,7 @@ Public Class OBJBox
     For i = 0 To bmpHeight - 1
       ptrRowCurrent = CType(ptr.ToInt64 + (i * stride), IntPtr)
       For j = 0 To bmpWidth - 1
-        offsetShadow = CType(ptrRowCurrent.ToInt64 + (j * bitsPerPixel), IntPtr)
+        offsetShadow = CType(ptrRowCurrent.ToInt64 + (j * bytesPerPixel), IntPtr)
         alphaShadow = ReadByte(offsetShadow, aOffset)
         ' Only pixels whose alpha is exactly Ashadow act as sources. Anti-aliased edges and pixels
         ' with any other alpha do not spread.
@@ -397,26 +397,26 @@ Public Class OBJBox
             If (real_ax >= bmpWidth) Then Continue For
 
             Try
-              offsetShape = CType(ptrRowShape.ToInt64 + (real_ax * bitsPerPixel), IntPtr)
+              offsetShape = CType(ptrRowShape.ToInt64 + (real_ax * bytesPerPixel), IntPtr)
               alphaShape = ReadByte(offsetShape, aOffset)
 
               ' Nothing is painted where the box itself sits. bitmapShape holds the untranslated
               ' shape in the shadow colour, so any neighbour that is solid there stays as it is.
               If (alphaShape = Ashadow) Then Continue For
 
-              offsetShadow = CType(ptrRowShadow.ToInt64 + (real_ax * bitsPerPixel), IntPtr)
+              offsetShadow = CType(ptrRowShadow.ToInt64 + (real_ax * bytesPerPixel), IntPtr)
               alphaShadow = ReadByte(offsetShadow, aOffset)
               If (alphaShadow = Ashadow) Then Continue For
 
-              redPixel = matrixShadow(ay + shift, ax + shift)
+              alphaCone = matrixShadow(ay + shift, ax + shift)
               ' A neighbour is only raised, never lowered, so overlapping cones merge to their
               ' maximum instead of adding up.
-              If (alphaShadow >= redPixel) Then Continue For
+              If (alphaShadow >= alphaCone) Then Continue For
 
               WriteByte(offsetShadow, 0, Bshadow)
               WriteByte(offsetShadow, 1, Gshadow)
               WriteByte(offsetShadow, 2, Rshadow)
-              WriteByte(offsetShadow, aOffset, CByte(redPixel))
+              WriteByte(offsetShadow, aOffset, CByte(alphaCone))
             Catch ex As Exception
             End Try
           Next
