@@ -196,7 +196,6 @@ Public Class OBJBox
       Return False
     End Try
     Dim strPicInFrames = m_vbh.OptimiseFileCompare(m_kernel, strFileName, tmppic)
-    strPicInFrames = strPicInFrames
 
     Dim l_padding As Integer = 0
     Dim t_padding As Integer = 0
@@ -634,7 +633,6 @@ Public Class OBJBox
       m_bmpbox = Nothing
     End If
 
-    Dim pixelShift As Integer
     Dim skewX As Integer
     Dim skewY As Integer
     Dim border_red As Integer
@@ -688,8 +686,7 @@ Public Class OBJBox
     m_kernel.FindColorInPalette(m_BorderColor, bs, pR, pG, pB, idx, -1)
     ' bs scaled by 255 is used as the alpha, so bs must lie between 0 and 1. Color.FromArgb throws
     ' outside 0 to 255.
-    pixelShift = CInt(bs * 255)
-    border_alpha = pixelShift
+    border_alpha = CInt(bs * 255)
 
     border_red = pR
     border_green = pG
@@ -792,8 +789,7 @@ Public Class OBJBox
     Dim bodycol1_green As Integer
     Dim bodycol1_blue As Integer
     m_kernel.FindColorInPalette(m_BodyGradientColor1, bs, bodycol1_red, bodycol1_green, bodycol1_blue, idx, -1)
-    pixelShift = CInt(bs * 255)
-    bodycol1_alpha = pixelShift
+    bodycol1_alpha = CInt(bs * 255)
     Dim bodycolor1 As Color = Color.FromArgb(bodycol1_alpha, bodycol1_red, bodycol1_green, bodycol1_blue)
     'Object Body Gradient Color 2
     Dim bodycol2_alpha As Integer
@@ -801,8 +797,7 @@ Public Class OBJBox
     Dim bodycol2_green As Integer
     Dim bodycol2_blue As Integer
     m_kernel.FindColorInPalette(m_BodyGradientColor2, bs, bodycol2_red, bodycol2_green, bodycol2_blue, idx, -1)
-    pixelShift = CInt(bs * 255)
-    bodycol2_alpha = pixelShift
+    bodycol2_alpha = CInt(bs * 255)
     Dim bodycolor2 As Color = Color.FromArgb(bodycol2_alpha, bodycol2_red, bodycol2_green, bodycol2_blue)
 
     'Object Header Gradient Color 1
@@ -811,8 +806,7 @@ Public Class OBJBox
     Dim headercol1_green As Integer
     Dim headercol1_blue As Integer
     m_kernel.FindColorInPalette(m_HeaderGradientColor1, bs, headercol1_red, headercol1_green, headercol1_blue, idx, -1)
-    pixelShift = CInt(bs * 255)
-    headercol1_alpha = pixelShift
+    headercol1_alpha = CInt(bs * 255)
     Dim headercolor1 As Color = Color.FromArgb(headercol1_alpha, headercol1_red, headercol1_green, headercol1_blue)
     'Object Header Gradient Color 2
     Dim headercol2_alpha As Integer
@@ -820,8 +814,7 @@ Public Class OBJBox
     Dim headercol2_green As Integer
     Dim headercol2_blue As Integer
     m_kernel.FindColorInPalette(m_HeaderGradientColor2, bs, headercol2_red, headercol2_green, headercol2_blue, idx, -1)
-    pixelShift = CInt(bs * 255)
-    headercol2_alpha = pixelShift
+    headercol2_alpha = CInt(bs * 255)
     Dim headercolor2 As Color = Color.FromArgb(headercol2_alpha, headercol2_red, headercol2_green, headercol2_blue)
 
     'Object Footer Gradient Color 1
@@ -830,8 +823,7 @@ Public Class OBJBox
     Dim footercol1_green As Integer
     Dim footercol1_blue As Integer
     m_kernel.FindColorInPalette(m_FooterGradientColor1, bs, footercol1_red, footercol1_green, footercol1_blue, idx, -1)
-    pixelShift = CInt(bs * 255)
-    footercol1_alpha = pixelShift
+    footercol1_alpha = CInt(bs * 255)
     Dim footercolor1 As Color = Color.FromArgb(footercol1_alpha, footercol1_red, footercol1_green, footercol1_blue)
 
     'Object Footer Gradient Color 2
@@ -840,8 +832,7 @@ Public Class OBJBox
     Dim footercol2_green As Integer
     Dim footercol2_blue As Integer
     m_kernel.FindColorInPalette(m_FooterGradientColor2, bs, footercol2_red, footercol2_green, footercol2_blue, idx, -1)
-    pixelShift = CInt(bs * 255)
-    footercol2_alpha = pixelShift
+    footercol2_alpha = CInt(bs * 255)
     Dim footercolor2 As Color = Color.FromArgb(footercol2_alpha, footercol2_red, footercol2_green, footercol2_blue)
 
     Dim brushFrame As Brush = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
@@ -876,8 +867,7 @@ Public Class OBJBox
     ' BEGIN: Find Object Shadow Color
 
     m_kernel.FindColorInPalette(m_ShadowColor, bs, pR, pG, pB, idx, -1)
-    pixelShift = CInt(bs * 255)
-    Dim shadow_alpha = pixelShift
+    Dim shadow_alpha = CInt(bs * 255)
 
     Dim shadow_red = pR
     Dim shadow_green = pG
@@ -886,7 +876,7 @@ Public Class OBJBox
     Dim shadowColor As Color = Color.FromArgb(shadow_alpha, shadow_red, shadow_green, shadow_blue)
     ' brush_shadow holds the border colour. It is passed as the frame brush, and brushFrame, the
     ' body fill, is passed as the inner brush.
-    Dim brush_shadow = New SolidBrush(CType(bordercolor, Color))
+    Dim brush_shadow = New SolidBrush(bordercolor)
     ' header_y and footer_y must match the origins used for the header and footer brushes above.
     m_bmpbox = BuildObjectPathAndShadow(pathShape, pathInner, pathInnerTrans, wi, hi, skewX, skewY, shadowColor, m_ShadowBlur, brush_shadow, brushFrame, m_Header, inty, m_HeaderHeight, brushHeader, m_Footer, inty + inth - m_FooterHeight, m_FooterHeight, brushFooter, border_thick)
 
