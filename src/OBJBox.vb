@@ -835,7 +835,7 @@ Public Class OBJBox
     footercol2_alpha = CInt(bs * 255)
     Dim footercolor2 As Color = Color.FromArgb(footercol2_alpha, footercol2_red, footercol2_green, footercol2_blue)
 
-    Dim brushFrame As Brush = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
+    Dim brushBody As Brush = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
     ' An image fill is composed once onto a res_w x res_h bitmap over the body gradient and then
     ' used as a TextureBrush. Stretch mode fills the whole bitmap; otherwise the rect from
     ' GetBmpBestFitRect is used.
@@ -845,17 +845,17 @@ Public Class OBJBox
         cb.GetBmpBestFitRect(res_w, res_h, rect)
         Dim bmpTexture As New Bitmap(res_w, res_h, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim gbmpTexture As Graphics = Graphics.FromImage(bmpTexture)
-        brushFrame.Dispose()
-        brushFrame = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
-        gbmpTexture.FillRectangle(brushFrame, 0, 0, res_w, res_h)
+        brushBody.Dispose()
+        brushBody = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
+        gbmpTexture.FillRectangle(brushBody, 0, 0, res_w, res_h)
         If m_BodyBGBitmapKeepRatio = BgBitmapStretch Then
           cb.Draw(gbmpTexture, 0, 0, res_w, res_h)
         Else
           cb.Draw(gbmpTexture, rect.X, rect.Y, rect.Width, rect.Height)
         End If
         gbmpTexture.Dispose()
-        brushFrame.Dispose()
-        brushFrame = New TextureBrush(bmpTexture)
+        brushBody.Dispose()
+        brushBody = New TextureBrush(bmpTexture)
         bmpTexture.Dispose()
       End Using
     End If
@@ -874,11 +874,11 @@ Public Class OBJBox
     Dim shadow_blue = pB
     ' END: Find Routine
     Dim shadowColor As Color = Color.FromArgb(shadow_alpha, shadow_red, shadow_green, shadow_blue)
-    ' brush_shadow holds the border colour. It is passed as the frame brush, and brushFrame, the
+    ' brush_border holds the border colour. It is passed as the frame brush, and brushBody, the
     ' body fill, is passed as the inner brush.
-    Dim brush_shadow = New SolidBrush(bordercolor)
+    Dim brush_border = New SolidBrush(bordercolor)
     ' header_y and footer_y must match the origins used for the header and footer brushes above.
-    m_bmpbox = BuildObjectPathAndShadow(pathShape, pathInner, pathInnerTrans, wi, hi, skewX, skewY, shadowColor, m_ShadowBlur, brush_shadow, brushFrame, m_Header, inty, m_HeaderHeight, brushHeader, m_Footer, inty + inth - m_FooterHeight, m_FooterHeight, brushFooter, border_thick)
+    m_bmpbox = BuildObjectPathAndShadow(pathShape, pathInner, pathInnerTrans, wi, hi, skewX, skewY, shadowColor, m_ShadowBlur, brush_border, brushBody, m_Header, inty, m_HeaderHeight, brushHeader, m_Footer, inty + inth - m_FooterHeight, m_FooterHeight, brushFooter, border_thick)
 
   End Sub
 
