@@ -845,8 +845,6 @@ Public Class OBJBox
         cb.GetBmpBestFitRect(res_w, res_h, rect)
         Dim bmpTexture As New Bitmap(res_w, res_h, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim gbmpTexture As Graphics = Graphics.FromImage(bmpTexture)
-        brushBody.Dispose()
-        brushBody = GetBrush(m_BodyGradientStyle, bodycolor1, bodycolor2, intx, inty, intw + 1, inth + 1)
         gbmpTexture.FillRectangle(brushBody, 0, 0, res_w, res_h)
         If m_BodyBGBitmapKeepRatio = BgBitmapStretch Then
           cb.Draw(gbmpTexture, 0, 0, res_w, res_h)
